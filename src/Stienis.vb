@@ -1,0 +1,103 @@
+Public Class Stienis
+
+    Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.Click
+
+    End Sub
+
+    Private Sub LineShape1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LineShape1.Click
+        ' The selected point is kept as this label's text, and MouseMove compares these exact
+        ' strings.
+        IzveletaisPunkts.Text = "Stienis"
+    End Sub
+    
+    
+    Private Sub OvalShape1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OvalShape1.Click
+        IzveletaisPunkts.Text = "SakumaPunkts"
+    End Sub
+
+    Private Sub OvalShape1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles OvalShape1.MouseDown
+
+    End Sub
+    ''' <summary>
+    ''' Centres the line ends on both ovals and returns the length. The slope is rise over length
+    ''' times 100, so dx=100, dy=4 gives L=100.08 and 4.00.
+    ''' </summary>
+    Public Function Linija() 'izsuada linijas garumu
+        LineShape1.X1 = OvalShape1.Left + (OvalShape1.Width) / 2
+        LineShape1.Y1 = OvalShape1.Top + (OvalShape1.Height) / 2
+        LineShape1.X2 = OvalShape2.Left + (OvalShape2.Width) / 2
+        LineShape1.Y2 = OvalShape2.Top + (OvalShape2.Height) / 2
+        Dim X_vieta_pirma As Decimal = 0
+        Dim Y_vieta_otra As Decimal = 0
+        Dim slipums As Decimal = 0
+
+        X_vieta_pirma = LineShape1.X2 - LineShape1.X1
+        Y_vieta_otra = LineShape1.Y2 - LineShape1.Y1
+        'pitagora teorema
+        slipums = CDec(Math.Sqrt((X_vieta_pirma * X_vieta_pirma) + (Y_vieta_otra * Y_vieta_otra)))
+
+
+        Label1.Text = "L=" & Format(slipums, "0.00")
+        'slīpuma noteikšana
+        Label2.Text = "Slīpums =" & Format((LineShape1.Y2 - LineShape1.Y1) / slipums * 100, "0.00")
+
+        Return slipums
+
+
+    End Function
+
+
+    Private Sub Stienis_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+
+        ' A point moves only while the left button is held.
+        If Control.MouseButtons = Windows.Forms.MouseButtons.Left Then
+
+        Else
+            Exit Sub
+        End If
+        'ja izvēlēts starta punkts vienmēr labajā pusē vienam no taškiem par konkrēto piestiprināt labajā pusē starta punkts
+        'uzskats ka stienis izvietots vienmēr gareinā stāvoklī 
+        If IzveletaisPunkts.Text = "SakumaPunkts" Then
+
+            ' The length is taken before this move, so one step can carry the rod past 300. The
+            ' start point is assumed to be on the left, so only moves further left are refused.
+            If (Linija() > 300) And (Control.MousePosition.X < OvalShape1.Left) Then
+                OvalShape1.Left = OvalShape1.Left
+                OvalShape1.Top = OvalShape1.Top
+            Else
+                OvalShape1.Left = Control.MousePosition.X
+                OvalShape1.Top = Control.MousePosition.Y - 25
+            End If
+
+        End If
+
+        If IzveletaisPunkts.Text = "BeiguPunkts" Then
+            ' The end point is assumed to be on the right, so only moves further right are
+            ' refused.
+            If (Linija() > 300) And (Control.MousePosition.X > OvalShape2.Left) Then
+                OvalShape2.Left = OvalShape2.Left
+                OvalShape2.Top = OvalShape2.Top
+
+            Else
+                OvalShape2.Left = Control.MousePosition.X
+                OvalShape2.Top = Control.MousePosition.Y - 25
+            End If
+        End If
+        'ja tās abas izvēlētas abas
+        If IzveletaisPunkts.Text = "Stienis" Then
+        End If
+        
+    End Sub
+
+    Private Sub OvalShape2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OvalShape2.Click
+
+    End Sub
+
+    Private Sub OvalShape2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles OvalShape2.MouseDown
+        IzveletaisPunkts.Text = "BeiguPunkts"
+    End Sub
+
+    Private Sub Stienis_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+    End Sub
+End Class
