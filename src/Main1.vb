@@ -449,9 +449,9 @@ Public Class Main1
         OvalForma.Label1.Text = "Robeža"
         OvalForma.Label2.Text = "Robeža"
 
-        ' This marker sits near the far corner of the area covered by the exported grid (x up to
-        ' 50100, y up to 3600).
-        OvalForma.Left = 50000
+        ' This marker sets the far corner of the grid's scroll area, so the grid scrolls to 320 m.
+        ' No window can be wider than 32767 pixels under X11, so it stays below that.
+        OvalForma.Left = 32000
         OvalForma.Top = 3000
 
         OvalForma.Width = 10

@@ -14,7 +14,7 @@ Public Class Rezgis
         Next
 
     End Sub
-    Private Sub Rezgis_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseClick
+    Private Sub Rezgis_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseClick, Panel1.MouseClick
         Form1.setParametri()
     End Sub
 
@@ -144,7 +144,7 @@ Public Class Rezgis
         End If
     End Sub
 
-    Private Sub Rezgis_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
+    Private Sub Rezgis_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp, Panel1.MouseUp
         Form1.ScrollVieta()
         PeleAtlaista = True
     End Sub
