@@ -642,7 +642,7 @@ Public Class Main1
                 dRow.Item("Y") = Komunikacija.Top
                 dRow.Item("Augstums") = Komunikacija.Height
                 dRow.Item("Platums") = Komunikacija.Width
-                Dim LinijasKrasa As Color = Komunikacija.ForeColor
+                Dim LinijasKrasa As Color = Komunikacija.Parametri.Color
                 dRow.Item("LinijasKrasa") = LinijasKrasa.ToArgb
                 Dim xFonts As System.ComponentModel.TypeConverter = System.ComponentModel.TypeDescriptor.GetConverter(GetType(Font))
                 dRow.Item("Fonts") = xFonts.ConvertToString(Komunikacija.Parametri.Fonts)
@@ -755,7 +755,7 @@ Public Class Main1
 
         ' The bitmap only covers the current size of Panel1. Anything drawn beyond Panel1.Width or
         ' Panel1.Height, including parts of the grid, is clipped.
-        Dim MyBitmap As New Bitmap(Platums, Augstums, Imaging.PixelFormat.Format16bppRgb555)
+        Dim MyBitmap As New Bitmap(Platums, Augstums, Imaging.PixelFormat.Format24bppRgb)
 
         'Sagatavojam grafisko objektu
         '------------------------------------------------------------------------------
@@ -1030,13 +1030,18 @@ Public Class Main1
         FrmWaiting.Refresh()
 
         ' The image is written as JPEG. Process.Start then opens the file with the application the
-        ' shell associates with .jpg.
+        ' shell associates with .jpg. Mono's shell execute hands no file to the desktop, so on Unix
+        ' the desktop's xdg-open gets it.
         MyBitmap.Save(SaveFileDialogs.FileName, Imaging.ImageFormat.Jpeg)
 
         oGraphics.Dispose()
         FrmWaiting.Dispose()
 
-        Process.Start(SaveFileDialogs.FileName)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" & SaveFileDialogs.FileName & """")
+        Else
+            Process.Start(SaveFileDialogs.FileName)
+        End If
 
     End Sub
 
@@ -1358,6 +1363,9 @@ Public Class Main1
 
         'Atver saiti pārlūkā
         Dim myProcess As New ProcessStartInfo(ToolStripStatusLabel3.Text)
+        ' Mono's shell execute hands no address to the desktop, so on Unix the desktop's xdg-open
+        ' gets it as a web address.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then myProcess = New ProcessStartInfo("xdg-open", "http://" & ToolStripStatusLabel3.Text)
         Process.Start(myProcess)
 
 

@@ -239,11 +239,11 @@ Public Class Rezgis
         Dim iSaSlegaLine As Pen = New Pen(Brushes.DeepSkyBlue, 8)
 
         For i = 0 To Tabula.DataGridView1.Rows.Count - 1 Step 1
-            ' Procenti is multiplied by PI/180 here, so it is used as an angle in degrees.
-            ' StienaGarums is the segment length in pixels, at 100 pixels per metre. Example: a
-            ' length of 300 at 10 gives dy = 300 * sin 10° ≈ 52.1 and dx ≈ 295.4.
-            Tabula.DataGridView1.Rows.Item(i).Cells.Item("Yass").Value = CDbl(maxstatusy) * Math.Sin(Tabula.DataGridView1.Rows.Item(i).Cells.Item("Procenti").Value * Math.PI / 180)
-            Tabula.DataGridView1.Rows.Item(i).Cells.Item("Xass").Value = CDbl(maxstatusy) * Math.Cos(Tabula.DataGridView1.Rows.Item(i).Cells.Item("Procenti").Value * Math.PI / 180)
+            ' Procenti is the slope in percent of the rod's length, as in the export. StienaGarums
+            ' is the segment length in pixels, at 100 pixels per metre. Example: a length of 300
+            ' at 10 gives dy = 0.10 * 300 = 30 and dx = sqrt(90000 - 900) ≈ 298.5.
+            Tabula.DataGridView1.Rows.Item(i).Cells.Item("Yass").Value = CDbl(maxstatusy) * Tabula.DataGridView1.Rows.Item(i).Cells.Item("Procenti").Value / 100
+            Tabula.DataGridView1.Rows.Item(i).Cells.Item("Xass").Value = Math.Sqrt(CDbl(maxstatusy) ^ 2 - Tabula.DataGridView1.Rows.Item(i).Cells.Item("Yass").Value ^ 2)
 
             ' Xass and Yass are rebuilt on every paint. After this step they hold absolute panel
             ' coordinates, not offsets, and other readers see the values from the last paint.

@@ -118,8 +118,9 @@ Public Class Tabula
 
     Private Sub DataGridView1_CellValidating(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles DataGridView1.CellValidating
         ' An empty cell passes without a range check. Any other value outside -100..100 cancels
-        ' the edit and keeps the user in the cell.
-        If e.FormattedValue = "" Then Exit Sub
+        ' the edit and keeps the user in the cell. Mono hands over the parsed value rather than
+        ' the edited text, so it is compared as text.
+        If Convert.ToString(e.FormattedValue) = "" Then Exit Sub
         If DataGridView1.Columns(e.ColumnIndex).Name = "Procenti" Then
 
         Else

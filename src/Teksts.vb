@@ -158,18 +158,19 @@ Public Class Teksts
         peleUzAplaIzmeru = False
     End Sub
     Private Sub Teksts_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
-        ' Only the control whose name is shown in the property panel is synced and resized, so
-        ' grid edits appear on the next paint.
+        ' Every text shows its own Parametri over the grid, so grid edits appear on the next
+        ' paint, which reaches a transparent control with the grid's.
+        Label1.Text = Parametri.Text
+        Label1.Font = Parametri.Fonts
+        Label1.ForeColor = Parametri.Color
+
+        ' Keeps a 5 px margin around the auto-sized label.
+        Me.Width = CType(Label1.Width + 5, Integer)
+        Me.Height = CType(Label1.Height + 5, Integer)
+
+        Me.BackColor = Color.Transparent
+        ' Only the control whose name is shown in the property panel comes to the front.
         If Me.Name = Main1.TextBoxPropertyObject.Text Then
-            Label1.Text = Parametri.Text
-            Label1.Font = Parametri.Fonts
-            Label1.ForeColor = Parametri.Color
-
-            ' Keeps a 5 px margin around the auto-sized label.
-            Me.Width = CType(Label1.Width + 5, Integer)
-            Me.Height = CType(Label1.Height + 5, Integer)
-
-            Me.BackColor = Color.Transparent
             Me.BringToFront()
             Label1.BringToFront()
         End If
