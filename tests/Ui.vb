@@ -5,6 +5,8 @@
 Friend Module Ui
     Private host As Form
     Private loopThread As Threading.Thread
+    Friend ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath, "caurdure-tests")
+    Friend ReadOnly OpenedFile As String = IO.Path.Combine(Folder, "opened")
 
     Friend ReadOnly Property Forms As Global.Caurdure.My.MyProject.MyForms
         Get
@@ -26,18 +28,27 @@ Friend Module Ui
     End Sub
 
     Private Sub Start()
+        ' The desktop's xdg-open is replaced by one that notes what it was handed.
+        Dim bin = IO.Path.Combine(Folder, "bin")
+        IO.Directory.CreateDirectory(bin)
+        IO.File.WriteAllText(IO.Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & OpenedFile & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(bin, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & Environment.GetEnvironmentVariable("PATH"))
         Dim ready As New Threading.ManualResetEvent(False)
         loopThread = New Threading.Thread(Sub()
-                                                   host = New Form
-                                                   Dim handle = host.Handle
-                                                   ready.Set()
-                                                   Application.Run()
-                                               End Sub)
+                                              host = New Form
+                                              Dim handle = host.Handle
+                                              ready.Set()
+                                              Application.Run()
+                                          End Sub)
         loopThread.IsBackground = True
         loopThread.SetApartmentState(Threading.ApartmentState.STA)
         loopThread.Start()
         ready.WaitOne()
-        Run(Sub() Forms.Main1.Show())
+        Run(Sub()
+                Forms.Main1.Show()
+                Pump()
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -60,12 +71,25 @@ Friend Module Ui
     ''' </summary>
     Friend Sub Restart()
         Answering(Sub() Forms.Main1.Close(), DialogResult.OK)
-        Run(Sub() Forms.Main1.Show())
+        Run(Sub()
+                Forms.Main1.Show()
+                Pump()
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Lets the program paint and handle what it has queued.
+    ''' </summary>
+    Friend Sub Pump()
+        For i = 1 To 5
+            Application.DoEvents()
+        Next
     End Sub
 
     ''' <summary>
     ''' Runs the action and answers the dialogs it opens, in turn: a path is typed into a file
-    ''' dialog and its button pressed, Nothing cancels it, a DialogResult closes a message box.
+    ''' dialog and its button pressed, Nothing cancels it, a DialogResult closes a message box, an
+    ''' Action(Of Form) handles another dialog. A dialog with no answer left is cancelled.
     ''' Returns the texts of the message boxes.
     ''' </summary>
     Friend Function Answering(ByVal action As Action, ByVal ParamArray answers() As Object) As List(Of String)
@@ -74,19 +98,23 @@ Friend Module Ui
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                       If pending.Count = 0 OrElse Not f.Visible Then Continue For
+                                       If Not f.Visible OrElse Not f.Modal Then Continue For
+                                       Dim answer = If(pending.Count > 0, pending.Dequeue(), Nothing)
                                        If f.GetType.Name = "MessageBoxForm" Then
                                            texts.Add(Field(f, "msgbox_text"))
-                                           f.DialogResult = pending.Dequeue()
+                                           f.DialogResult = If(answer, DialogResult.Cancel)
                                        ElseIf f.GetType.Name = "DialogForm" Then
                                            Dim dialog = Field(f, "owner")
-                                           Dim answer = pending.Dequeue()
-                                           If answer Is Nothing Then
-                                               Field(dialog, "cancelButton").PerformClick()
-                                           Else
+                                           If TypeOf answer Is String Then
                                                Field(dialog, "fileNameComboBox").Text = answer
                                                Field(dialog, "openSaveButton").PerformClick()
+                                           Else
+                                               Field(dialog, "cancelButton").PerformClick()
                                            End If
+                                       ElseIf TypeOf answer Is Action(Of Form) Then
+                                           DirectCast(answer, Action(Of Form)).Invoke(f)
+                                       Else
+                                           f.Close()
                                        End If
                                        Exit For
                                    Next
@@ -95,12 +123,34 @@ Friend Module Ui
                 timer.Start()
                 Try
                     action()
+                    Pump()
                 Finally
                     timer.Dispose()
                 End Try
             End Sub)
         Assert.Empty(pending)
         Return texts
+    End Function
+
+    ''' <summary>
+    ''' Edits a property in Main1's property grid as the user does.
+    ''' </summary>
+    Friend Sub EditProperty(ByVal label As String, ByVal value As Object)
+        Dim grid = Forms.Main1.PropertyGrid1
+        Dim item = FindItem(grid.GetType.GetProperty("RootGridItem", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(grid), label)
+        Dim args = New Object() {value, Nothing}
+        item.GetType.GetMethod("SetValue", {GetType(Object), GetType(String).MakeByRefType}).Invoke(item, args)
+        Assert.Null(args(1))
+        Pump()
+    End Sub
+
+    Private Function FindItem(ByVal item As GridItem, ByVal label As String) As GridItem
+        If item.Label = label Then Return item
+        For Each child As GridItem In item.GridItems
+            Dim found = FindItem(child, label)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
     End Function
 
     Private Function Field(ByVal target As Object, ByVal name As String) As Object
@@ -115,15 +165,17 @@ Friend Module Ui
     ''' Raises a control's protected event method, as the mouse or the keyboard would.
     ''' </summary>
     Friend Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
-        Dim t = target.GetType
-        Dim m = t.GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {e.GetType}, Nothing)
-        m.Invoke(target, {e})
+        target.GetType.GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {e.GetType}, Nothing).Invoke(target, {e})
+        Pump()
     End Sub
 
+    Friend Function Mouse(ByVal x As Integer, ByVal y As Integer) As MouseEventArgs
+        Return New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
+    End Function
+
     Friend Function Temp(ByVal name As String) As String
-        Dim folder = IO.Path.Combine(IO.Path.GetTempPath, "caurdure-tests")
-        IO.Directory.CreateDirectory(folder)
-        Dim path = IO.Path.Combine(folder, name)
+        IO.Directory.CreateDirectory(Folder)
+        Dim path = IO.Path.Combine(Folder, name)
         IO.File.Delete(path)
         Return path
     End Function
