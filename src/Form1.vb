@@ -44,7 +44,6 @@ Public Class Form1
     ''' visible edges.
     ''' </summary>
     Public Sub ScrollVieta()
-        Rezgis1.Panel1.Invalidate()
-        Rezgis1.Panel1.Update()
+        Rezgis1.Panel1.Refresh()
     End Sub
 End Class

@@ -4,10 +4,6 @@
 <Collection("Caurdure")>
 Public Class JobTests
 
-    Private Shared Function Main() As Global.Caurdure.Main1
-        Return Forms.Main1
-    End Function
-
     Private Shared Function Rows() As DataGridViewRowCollection
         Return Forms.Tabula.DataGridView1.Rows
     End Function

@@ -5,10 +5,6 @@
 <Collection("Caurdure")>
 Public Class RuleTests
 
-    Private Shared Function Main() As Global.Caurdure.Main1
-        Return Forms.Main1
-    End Function
-
     ''' <summary>
     ''' Puts rods with these slopes into the table, runs the check from the given row and returns
     ''' the slopes and the danger flags.

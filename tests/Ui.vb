@@ -14,6 +14,10 @@ Friend Module Ui
         End Get
     End Property
 
+    Friend Function Main() As Global.Caurdure.Main1
+        Return Forms.Main1
+    End Function
+
     Friend Sub Run(ByVal action As Action)
         If host Is Nothing Then Start()
         Dim failure As Exception = Nothing

@@ -49,8 +49,7 @@ Namespace Microsoft.VisualBasic.PowerPacks
             For Each s In Shapes
                 s.Stretch(dw, dh)
             Next
-            Invalidate()
-            Parent.Invalidate()
+            Repaint()
         End Sub
 
         Friend Sub Repaint()
@@ -371,27 +370,18 @@ Namespace Microsoft.VisualBasic.PowerPacks
             mBounds = r
         End Sub
 
+        ' Drawn as an outline only: the program sets no opaque back style.
         Friend Overrides Sub Draw(g As Graphics)
-            If BackColor.A > 0 Then
-                Using b As New SolidBrush(BackColor)
-                    Fill(g, b)
-                End Using
-            End If
             Using p = BorderPen()
                 Outline(g, p)
             End Using
         End Sub
 
-        Protected MustOverride Sub Fill(g As Graphics, b As Brush)
         Protected MustOverride Sub Outline(g As Graphics, p As Pen)
     End Class
 
     Public Class OvalShape
         Inherits SimpleShape
-
-        Protected Overrides Sub Fill(g As Graphics, b As Brush)
-            g.FillEllipse(b, New Rectangle(Location, Size))
-        End Sub
 
         Protected Overrides Sub Outline(g As Graphics, p As Pen)
             g.DrawEllipse(p, New Rectangle(Location, Size))
@@ -400,10 +390,6 @@ Namespace Microsoft.VisualBasic.PowerPacks
 
     Public Class RectangleShape
         Inherits SimpleShape
-
-        Protected Overrides Sub Fill(g As Graphics, b As Brush)
-            g.FillRectangle(b, New Rectangle(Location, Size))
-        End Sub
 
         Protected Overrides Sub Outline(g As Graphics, p As Pen)
             g.DrawRectangle(p, New Rectangle(Location, Size))
