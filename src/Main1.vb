@@ -42,7 +42,7 @@ Public Class Main1
 
         'Pievienojam stienu sarakstu un atgūstam parametrus (Parametrs - 23.01.2012)
         StienuSaraksts.Parametri.Zīmējums = "StienuSaraksts"
-        StienuSaraksts.Name = Guid.NewGuid.ToString 'Nepieciešams sakarā ar to, ka varētu būt vairāki mainīgie
+        StienuSaraksts.Name = "StienuSaraksts"
         StienuSaraksts.Tag = "StienuSaraksts"
         StienuSaraksts.Parametri.Text = LanguageText("Stienu saraksts")
         StienuSaraksts.Parametri.Color = Color.Blue
@@ -208,7 +208,7 @@ Public Class Main1
                 If ds1.Tables(1).Rows(ctr)("KomunikacijasVeids") = "Stienis" Then
                     Tabula.DataGridView1.Rows.Add()
                     Tabula.DataGridView1.Rows(Tabula.DataGridView1.Rows.Count - 1).Cells("StienaNumurs").Value = Tabula.DataGridView1.Rows.Count
-                    Tabula.DataGridView1.Rows(Tabula.DataGridView1.Rows.Count - 1).Cells("Procenti").Value = ds1.Tables(1).Rows(ctr)("X")
+                    Tabula.DataGridView1.Rows(Tabula.DataGridView1.Rows.Count - 1).Cells("Procenti").Value = CDec(ds1.Tables(1).Rows(ctr)("X"))
                     'Parbauda un attēlo krāsā stieņa leņķi, ja tas sakrīt ar pieļaujamo
                     Tabula.ParbauditLenkus(Tabula.DataGridView1.Rows.Count - 2)
                 End If
@@ -218,7 +218,7 @@ Public Class Main1
         End If
 
         Form1.Rezgis1.Panel1.Refresh()
-        Form1.Rezgis1.Panel1.AutoScrollPosition = New System.Drawing.Point(0, 0)
+        Form1.Rezgis1.AutoScrollPosition = New System.Drawing.Point(0, 0)
         Form1.Rezgis1.Panel1.SendToBack()
         Form1.Refresh()
 
@@ -464,7 +464,9 @@ Public Class Main1
 
         ' The border markers go on Rezgis1 itself, not Panel1. NodzesamZimejumus, the save loop
         ' and the export loops only touch Panel1.Controls, so the markers survive New and Open and
-        ' are never saved.
+        ' are never saved. They are no tab stops, so the focus of a removed shape does not move
+        ' to them and scroll the grid there.
+        OvalForma.TabStop = False
         Form1.Rezgis1.Controls.Add(OvalForma)
         Form1.Rezgis1.AutoScrollPosition = New Point(0, 0)
 
@@ -488,6 +490,7 @@ Public Class Main1
         OvalForma.OvalShape1.BorderWidth = 2
         OvalForma.Kvadrats.BorderWidth = 2
 
+        OvalForma.TabStop = False
         Form1.Rezgis1.Controls.Add(OvalForma)
         Form1.Rezgis1.AutoScrollPosition = New Point(0, 0)
 
@@ -502,8 +505,8 @@ Public Class Main1
         StienuSaraksts.Tag = "StienuSaraksts"
         StienuSaraksts.Parametri.Text = LanguageText("Stienu saraksts")
         StienuSaraksts.Parametri.Color = Color.Blue
-        ' The rod list is flagged as non-removable and, unlike the copy set up in
-        ' NodzesamZimejumus, is given the fixed name "StienuSaraksts".
+        ' The rod list is flagged as non-removable and, as in NodzesamZimejumus, is given the
+        ' fixed name "StienuSaraksts".
         StienuSaraksts.CanNotBeRemoved = True
         StienuSaraksts.Refresh()
         Form1.Rezgis1.Panel1.Controls.Add(StienuSaraksts)

@@ -105,11 +105,6 @@ Public Class Tabula
                 If (DataGridView1.Columns(e.ColumnIndex).Name = "StienaNumurs") Or (DataGridView1.Columns(e.ColumnIndex).Name = "DzilumsKol") Then e.CellStyle.BackColor = Color.Silver Else e.CellStyle.BackColor = Color.White
             End If
         End If
-        ' The last row is always painted in its normal colours, so it never shows red even when
-        ' Bistams is 1.
-        If e.RowIndex = DataGridView1.RowCount - 1 Then
-            If (DataGridView1.Columns(e.ColumnIndex).Name = "StienaNumurs") Or (DataGridView1.Columns(e.ColumnIndex).Name = "DzilumsKol") Then e.CellStyle.BackColor = Color.Silver Else e.CellStyle.BackColor = Color.White
-        End If
     End Sub
 
     Private Sub DataGridView1_CellParsing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellParsingEventArgs) Handles DataGridView1.CellParsing
@@ -152,7 +147,7 @@ Public Class Tabula
         Me.DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells("StienaNumurs").Value = DataGridView1.Rows.Count
 
         If DataGridView1.Rows.Count = 1 Then
-            Me.DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells("Procenti").Value = 22
+            Me.DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells("Procenti").Value = 22D
         Else
             ' A new row copies its predecessor. The check then starts at that predecessor, so with
             ' CheckBox1 checked the new row drops by MAXliekums.

@@ -5,7 +5,7 @@ Public Class Teksts
         '-----------------------------------------------------------------------------------------
         Private Nosaukums As String
         Private KomunikacijasVeids As String
-        Private AplaKrasa As System.Drawing.Color
+        Private AplaKrasa As System.Drawing.Color = System.Drawing.Color.Black
         Private Pfonts As System.Drawing.Font
         '-----------------------------------------------------------------------------------------
         <Category("Properties"), Description("Teksts")> _
@@ -174,6 +174,15 @@ Public Class Teksts
             Me.BringToFront()
             Label1.BringToFront()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono's DrawToBitmap leaves out child controls, so the label that holds the words is drawn
+    ''' after the control itself.
+    ''' </summary>
+    Public Shadows Sub DrawToBitmap(ByVal bitmap As Bitmap, ByVal targetBounds As Rectangle)
+        MyBase.DrawToBitmap(bitmap, targetBounds)
+        Label1.DrawToBitmap(bitmap, New Rectangle(targetBounds.X + Label1.Left, targetBounds.Y + Label1.Top, Label1.Width, Label1.Height))
     End Sub
 
     Private Sub Label1_Click(sender As Object, e As EventArgs) Handles Label1.Click

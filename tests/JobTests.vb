@@ -37,8 +37,10 @@ Public Class JobTests
                 Main.ToolStripButton3.PerformClick()
                 AddRods(2)
                 Forms.Form1.ProjektaParametri.StienaGarums = 100
+                Click(Drawn.OfType(Of Global.Caurdure.OvalsAplis).Single().ShapeContainer1, 50, 50)
                 Main.NewToolStripButton.PerformClick()
                 Assert.Equal({CType(Main.StienuSaraksts, Control)}, Drawn)
+                Assert.Equal(Point.Empty, Forms.Form1.Rezgis1.AutoScrollPosition)
                 Assert.Equal(0, Rows.Count)
                 Dim p = Forms.Form1.ProjektaParametri
                 Assert.Equal("Nenosaukts Projekts", p.Nosaukums)
@@ -76,21 +78,27 @@ Public Class JobTests
     Public Sub Job4_RodTable_AddEditCheckAndRemove()
         Run(Sub()
                 Main.NewToolStripButton.PerformClick()
-                AddRods(2)
-                Assert.Equal({22, 22}, Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("Procenti").Value)))
-                Assert.Equal("Stienis nr. 1 = 22%" & vbNewLine & "Stienis nr. 2 = 22%", Main.StienuSaraksts.Parametri.Text)
+                AddRods(3)
+                Assert.Equal({22, 22, 22}, Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("Procenti").Value)))
+                Assert.Equal("Stienis nr. 1 = 22%" & vbNewLine & "Stienis nr. 2 = 22%" & vbNewLine & "Stienis nr. 3 = 22%", Main.StienuSaraksts.Parametri.Text)
                 Assert.Equal("0.66 m", Rows(0).Cells("DzilumsKol").Value)
+                Assert.True(TypeSlope(2, "30"))
+                Assert.Equal(1, Rows(2).Cells("Bistams").Value)
                 Dim grid = Forms.Tabula.DataGridView1
-                grid.CurrentCell = Rows(1).Cells("Procenti")
-                grid.BeginEdit(True)
-                grid.EditingControl.Text = "30"
-                Assert.True(grid.EndEdit())
-                Pump()
-                Assert.Equal(1, Rows(1).Cells("Bistams").Value)
-                Assert.Equal("Stienis nr. 1 = 22%" & vbNewLine & "Stienis nr. 2 = 30%", Main.StienuSaraksts.Parametri.Text)
+                Dim cell = grid.GetCellDisplayRectangle(grid.Columns("Procenti").Index, 2, False)
+                grid.ClearSelection()
+                Using picture As New Bitmap(grid.Width, grid.Height)
+                    grid.DrawToBitmap(picture, New Rectangle(0, 0, grid.Width, grid.Height))
+                    Assert.Equal(Color.Red.ToArgb, picture.GetPixel(cell.X + 3, cell.Y + cell.Height \ 2).ToArgb)
+                End Using
+                Assert.True(TypeSlope(1, "22.5"))
+                Assert.Equal("1.34 m", Rows(1).Cells("DzilumsKol").Value)
+                Assert.False(TypeSlope(1, ""))
+                Assert.Equal(22.5D, Rows(1).Cells("Procenti").Value)
+                Assert.Equal("Stienis nr. 1 = 22%" & vbNewLine & "Stienis nr. 2 = 22.5%" & vbNewLine & "Stienis nr. 3 = 30%", Main.StienuSaraksts.Parametri.Text)
                 Forms.Tabula.Button2.PerformClick()
-                Assert.Equal(1, Rows.Count)
-                Assert.Equal("Stienis nr. 1 = 22%", Main.StienuSaraksts.Parametri.Text)
+                Assert.Equal(2, Rows.Count)
+                Assert.Equal("Stienis nr. 1 = 22%" & vbNewLine & "Stienis nr. 2 = 22.5%", Main.StienuSaraksts.Parametri.Text)
             End Sub)
     End Sub
 
@@ -151,15 +159,17 @@ Public Class JobTests
                 Raise(oval.ShapeContainer1, "OnMouseMove", Mouse(handle.Left + 22, handle.Top + 12))
                 Raise(oval.ShapeContainer1, "OnMouseUp", Mouse(handle.Left + 22, handle.Top + 12))
                 Assert.Equal(New Size(167, height + 7), oval.Size)
-                Raise(oval, "OnKeyPress", New KeyPressEventArgs("x"c))
-                Assert.DoesNotContain(oval, Drawn)
-
                 Main.ToolStripButton2.PerformClick()
-                Dim square = Drawn.OfType(Of Global.Caurdure.OvalsAplis).Single()
+                Dim square = Drawn.OfType(Of Global.Caurdure.OvalsAplis).Single(Function(s) s IsNot oval)
                 Pump()
                 Assert.Equal("Betona elements", square.Label1.Text)
                 Assert.True(square.Kvadrats.Visible)
-                square.Left += 300
+                For Each shape In {oval, square}
+                    Dim others = Drawn.Where(Function(c) c IsNot shape).ToList()
+                    Click(shape.ShapeContainer1, 50, 50)
+                    Raise(Focused(), "OnKeyPress", New KeyPressEventArgs("x"c))
+                    Assert.Equal(others, Drawn)
+                Next
                 Main.ToolStripButton4.PerformClick()
                 Dim text = Drawn.OfType(Of Global.Caurdure.Teksts).Last()
                 Pump()
@@ -176,8 +186,8 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job7_DeleteRemovesTheSelectedObjectButNotTheRodList()
-        Restart()
         Run(Sub()
+                Main.NewToolStripButton.PerformClick()
                 Main.ToolStripButton3.PerformClick()
                 Dim oval = Drawn.OfType(Of Global.Caurdure.OvalsAplis).Single()
                 Raise(oval.ShapeContainer1, "OnMouseDown", Mouse(50, 50))
@@ -215,11 +225,12 @@ Public Class JobTests
                 text.Parametri.Color = Color.Red
                 font = New Font("Tahoma", 12)
                 text.Parametri.Fonts = font
+                Main.ToolStripButton4.PerformClick()
                 AddRods(2)
                 Rows(1).Cells("Procenti").Value = 10
             End Sub)
         Answering(Sub() Main.SaveToolStripButton.PerformClick(), path)
-        Run(Sub() Main.NewToolStripButton.PerformClick())
+        Run(Sub() Click(Drawn.OfType(Of Global.Caurdure.OvalsAplis).First().ShapeContainer1, 50, 50))
         Answering(Sub() Main.OpenToolStripButton.PerformClick(), path)
         Run(Sub()
                 Dim p = Forms.Form1.ProjektaParametri
@@ -231,11 +242,14 @@ Public Class JobTests
                 Assert.Equal(3, oval.OvalShape1.BorderWidth)
                 Assert.Equal(Color.Green.ToArgb, oval.OvalShape1.BorderColor.ToArgb)
                 Assert.Equal("Betona elements", shapes.Single(Function(s) s.Label2.Text = "Kvadrats").Label1.Text)
-                Dim text = Drawn.OfType(Of Global.Caurdure.Teksts).Single(Function(t) t.Tag = "KomunikacijasTeksts")
+                Assert.Equal(Point.Empty, Forms.Form1.Rezgis1.AutoScrollPosition)
+                Dim text = Drawn.OfType(Of Global.Caurdure.Teksts).Single(Function(t) t.Parametri.Text = "Gāzes vads")
                 Assert.Equal("Gāzes vads", text.Parametri.Text)
                 Assert.Equal(Color.Red.ToArgb, text.Parametri.Color.ToArgb)
                 Assert.Equal(font.Name & " 12", text.Parametri.Fonts.Name & " " & text.Parametri.Fonts.Size)
                 Assert.Equal("Gāzes vads", text.Controls(0).Text)
+                Dim plain = Drawn.OfType(Of Global.Caurdure.Teksts).Single(Function(t) t.Parametri.Text = "Teksts")
+                Assert.Equal(Color.Black.ToArgb, plain.Controls(0).ForeColor.ToArgb)
                 Assert.Equal({"22", "10"}, Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Procenti").Value)))
                 Assert.Equal({0, 1}, Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("Bistams").Value)))
                 Forms.Tabula.Button1.PerformClick()
@@ -244,7 +258,7 @@ Public Class JobTests
         Answering(Sub() Main.SaveToolStripButton.PerformClick(), New Object() {Nothing})
         Run(Sub()
                 Assert.Equal(3, Rows.Count)
-                Assert.Equal(4, Drawn.Count)
+                Assert.Equal(5, Drawn.Count)
                 Assert.True(Forms.Form1.ProjektaParametri.xLabots)
             End Sub)
     End Sub
@@ -255,9 +269,16 @@ Public Class JobTests
         If IO.File.Exists(OpenedFile) Then IO.File.Delete(OpenedFile)
         Run(Sub()
                 Main.NewToolStripButton.PerformClick()
-                AddRods(1)
+                AddRods(2)
                 Main.ToolStripButton3.PerformClick()
                 Drawn.OfType(Of Global.Caurdure.OvalsAplis).Single().Location = New Point(500, 150)
+                Main.ToolStripButton4.PerformClick()
+                Dim text = Drawn.OfType(Of Global.Caurdure.Teksts).Last()
+                text.Parametri.Text = "Gāzes vads"
+                text.Parametri.Color = Color.Red
+                text.Parametri.Fonts = New Font("Tahoma", 12)
+                Main.ToolStripButton4.PerformClick()
+                Drawn.OfType(Of Global.Caurdure.Teksts).Last().Location = New Point(700, 400)
                 Pump()
             End Sub)
         Answering(Sub() Main.PrintPreviewToolStripButton.PerformClick(), path)
@@ -271,6 +292,18 @@ Public Class JobTests
                     Assert.True(line.R > 180 AndAlso line.R < 240 AndAlso line.G > 180 AndAlso line.G < 240, line.ToString)
                     Dim outline = picture.GetPixel(501, 200)
                     Assert.True(outline.R > 150 AndAlso outline.G < 120, outline.ToString)
+                    ' Each text's letters are there in its colour: the red one, the new black one and
+                    ' the rod list's blue lines.
+                    For Each shown In Drawn.OfType(Of Global.Caurdure.Teksts)
+                        Dim letters = 0
+                        For x = shown.Left To shown.Right - 1
+                            For y = shown.Top To shown.Bottom - 1
+                                Dim seen = picture.GetPixel(x, y)
+                                If Math.Abs(CInt(seen.R) - shown.Parametri.Color.R) + Math.Abs(CInt(seen.G) - shown.Parametri.Color.G) + Math.Abs(CInt(seen.B) - shown.Parametri.Color.B) < 150 Then letters += 1
+                            Next
+                        Next
+                        Assert.True(letters > 20, shown.Parametri.Text & ": " & letters)
+                    Next
                 End Using
             End Sub)
         Assert.Equal(path, IO.File.ReadAllText(OpenedFile).Trim())
@@ -358,21 +391,24 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job14_ComputerInfo_BackgroundWorkEndsInWmiAndTheProgramGoesOn()
+    Public Sub Job14_ComputerInfo_GathersTheFactsAndTheLicenceServerRefuses()
         Dim info As Global.Caurdure.ComputerInfo = Nothing
         Dim finished = False
         Run(Sub()
                 info = New Global.Caurdure.ComputerInfo
                 AddHandler info.LicenceReiceived, Sub() finished = True
             End Sub)
-        For i = 1 To 100
+        For i = 1 To 300
             If finished Then Exit For
             Run(Sub() Pump())
             Threading.Thread.Sleep(100)
         Next
         Assert.True(finished)
-        Assert.Null(info.ProcessorId)
-        Assert.Null(info.Licence)
-        Run(Sub() Assert.True(Main.Visible))
+        For Each fact In {info.ComputerName, info.OS, info.UserName, info.AppName, info.Version, info.ProcessorId, info.UUID}
+            Assert.False(String.IsNullOrEmpty(fact))
+        Next
+        Assert.Equal("127.0.0.1", info.PublicIP)
+        Assert.Empty(info.Licence)
+        Assert.Equal("No licence for computer " & Environment.MachineName, info.Description)
     End Sub
 End Class

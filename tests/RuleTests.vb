@@ -51,16 +51,25 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub PercentCell_EmptyPassesAndOnlyMinus100To100IsTaken()
+    Public Sub PercentCell_OfAnOpenedRodTakesDecimalsOnlyFromMinus100To100AndKeepsItsSlopeWhenEmptied()
+        Dim path = Temp("stienis.ecdx")
         Run(Sub()
                 Main.NewToolStripButton.PerformClick()
                 Forms.Tabula.Button1.PerformClick()
+            End Sub)
+        Answering(Sub() Main.SaveToolStripButton.PerformClick(), path)
+        Answering(Sub() Main.OpenToolStripButton.PerformClick(), path)
+        Run(Sub()
                 Dim grid = Forms.Tabula.DataGridView1
                 For Each typed In {"", "100", "-100", "101", "-100.5"}
                     Dim check = CType(Activator.CreateInstance(GetType(DataGridViewCellValidatingEventArgs), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public, Nothing, New Object() {grid.Columns("Procenti").Index, 0, typed}, Nothing), DataGridViewCellValidatingEventArgs)
                     Raise(grid, "OnCellValidating", check)
                     Assert.True(check.Cancel = (Math.Abs(Val(typed)) > 100), typed)
                 Next
+                Assert.True(TypeSlope(0, "22.5"))
+                Assert.False(TypeSlope(0, ""))
+                Assert.Equal(22.5D, grid.Rows(0).Cells("Procenti").Value)
+                Assert.Equal("Stienis nr. 1 = 22.5%", Main.StienuSaraksts.Parametri.Text)
             End Sub)
     End Sub
 

@@ -173,6 +173,44 @@ Friend Module Ui
         Pump()
     End Sub
 
+    ''' <summary>
+    ''' Presses and releases the left button on a control through its window procedure, as the
+    ''' mouse does, so that Windows Forms' own focus handling runs too.
+    ''' </summary>
+    Friend Sub Click(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
+        Dim wndProc = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        For Each button In {&H201, &H202}
+            wndProc.Invoke(target, {Message.Create(target.Handle, button, New IntPtr(If(button = &H201, 1, 0)), New IntPtr(y * &H10000 + x))})
+        Next
+        Pump()
+    End Sub
+
+    ''' <summary>
+    ''' The control that holds Main1's focus, where the keyboard's keys go.
+    ''' </summary>
+    Friend Function Focused() As Control
+        Dim found As Control = Forms.Main1
+        Do While TypeOf found Is ContainerControl AndAlso DirectCast(found, ContainerControl).ActiveControl IsNot Nothing
+            found = DirectCast(found, ContainerControl).ActiveControl
+        Loop
+        Return found
+    End Function
+
+    ''' <summary>
+    ''' Types the text into a rod's % cell and leaves the cell; returns False, and cancels the
+    ''' edit, where the table does not take it.
+    ''' </summary>
+    Friend Function TypeSlope(ByVal row As Integer, ByVal text As String) As Boolean
+        Dim grid = Forms.Tabula.DataGridView1
+        grid.CurrentCell = grid.Rows(row).Cells("Procenti")
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        Dim taken = grid.EndEdit()
+        If Not taken Then grid.CancelEdit()
+        Pump()
+        Return taken
+    End Function
+
     Friend Function Mouse(ByVal x As Integer, ByVal y As Integer) As MouseEventArgs
         Return New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
     End Function

@@ -1,7 +1,7 @@
 ' Stand-in for the Visual Basic PowerPacks shape controls (Microsoft.VisualBasic.PowerPacks), which
 ' are not to be had here. It holds only the members that Caurdure calls: a ShapeContainer control
 ' that fills its parent, draws its shapes and hands the mouse to the shape under it (or to the
-' parent), and the oval, rectangle and line shapes.
+' parent) and the focus to the parent, and the oval, rectangle and line shapes.
 Namespace Microsoft.VisualBasic.PowerPacks
 
     Public Class ShapeContainer
@@ -16,6 +16,9 @@ Namespace Microsoft.VisualBasic.PowerPacks
 
         Public Sub New()
             SetStyle(ControlStyles.SupportsTransparentBackColor Or ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint, True)
+            ' It takes no focus of its own: a press gives it to the control it lies on, which
+            ' then gets the keys.
+            SetStyle(ControlStyles.Selectable, False)
             BackColor = Color.Transparent
         End Sub
 
@@ -77,6 +80,7 @@ Namespace Microsoft.VisualBasic.PowerPacks
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             MyBase.OnMouseDown(e)
+            If Parent IsNot Nothing Then Parent.Select()
             pressed = HitShape(e.Location)
             pressedParent = pressed Is Nothing
             If pressed IsNot Nothing Then pressed.RaiseMouse(Shape.MouseKind.Down, ForShape(pressed, e)) Else ToParent("OnMouseDown", e)
