@@ -29,9 +29,13 @@ Namespace System.Management
             For Each line In IO.File.ReadLines("/proc/cpuinfo")
                 If line.Trim() = "" Then Exit For
                 Dim parts = line.Split(":"c)
-                Dim value = parts(1).Trim()
+                Dim name = parts(0).Trim(), value = parts(1).Trim()
                 Dim number As Integer
-                If value.StartsWith("0x") Then fields(parts(0).Trim()) = Convert.ToInt32(value.Substring(2), 16) Else If Integer.TryParse(value, number) Then fields(parts(0).Trim()) = number
+                If value.StartsWith("0x") Then
+                    fields(name) = Convert.ToInt32(value.Substring(2), 16)
+                ElseIf Integer.TryParse(value, number) Then
+                    fields(name) = number
+                End If
             Next
             Dim id As Integer
             If fields.ContainsKey("CPU implementer") Then
