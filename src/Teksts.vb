@@ -89,22 +89,26 @@ Public Class Teksts
     '---------------------------------------------------------
     Dim pelesVietaFiguraX As Integer, pelesVietaFiguraY As Integer
     Private Sub Teksts_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Not selected by a click, which under Mono scrolls the grid away: MouseDown gives it the
+        ' focus instead.
+        SetStyle(ControlStyles.Selectable, False)
     End Sub
     '----------------------------------------------------------
     Sub setParametri()
         Label1.Text = Parametri.Text
         Label1.ForeColor = Parametri.Color
         Label1.Font = Parametri.Fonts
-        ' Depth is the control's top edge below the 100 px margin, at 100 px per metre.
-        ' AutoScrollPosition is negative when scrolled, so its absolute value adds back the part
-        ' scrolled off. Example: Top 250 and scroll -50 give (250+50-100)*0.01 = 2 m.
-        Parametri.KomunikacijasDzilums = CStr((Me.Top + Math.Abs(Form1.Rezgis1.AutoScrollPosition.Y) - 100) * 0.01) & " (m.)"
+        ' Depth is the control's top edge below the 100 px margin, at 100 px per metre. Top is
+        ' a place in Panel1, which scrolls with the text, so the scroll is not added. Example: Top
+        ' 300 gives (300-100)*0.01 = 2 m.
+        Parametri.KomunikacijasDzilums = CStr((Me.Top - 100) * 0.01) & " (m.)"
         ' Distance is taken at the label's horizontal centre and rounded to two decimals. Example:
-        ' Left 300, Width 40 and no scroll give (300-100+20)/100 = 2.2 m.
-        Parametri.KomunikacijasAttalums = CStr(Math.Round((Me.Left + Math.Abs(Form1.Rezgis1.AutoScrollPosition.X) - 100 + Me.Width / 2) / 100, 2)) & " (m.)"
+        ' Left 300 and Width 40 give (300-100+20)/100 = 2.2 m.
+        Parametri.KomunikacijasAttalums = CStr(Math.Round((Me.Left - 100 + Me.Width / 2) / 100, 2)) & " (m.)"
 
         Main1.TextBoxPropertyObject.Text = Me.Name
         Main1.PropertyGrid1.SelectedObject = Parametri
+        Main1.PropertyGrid1.Refresh()
     End Sub
     '-------------------------------------------------------------------
     Dim PeleKreisaisNospiests As Boolean = False
@@ -113,6 +117,7 @@ Public Class Teksts
     ''' Refreshes the property panel before the drag starts. Any mouse button starts a drag.
     ''' </summary>
     Private Sub Teksts_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
+        Me.Focus()
         setParametri()
         pelesVietaFiguraX = e.X
         pelesVietaFiguraY = e.Y

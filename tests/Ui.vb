@@ -186,14 +186,16 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
-    ''' The control that holds Main1's focus, where the keyboard's keys go.
+    ''' The control in Main1 that really holds the focus, where the keyboard's keys go (an
+    ''' ActiveControl need not hold it).
     ''' </summary>
     Friend Function Focused() As Control
         Dim found As Control = Forms.Main1
-        Do While TypeOf found Is ContainerControl AndAlso DirectCast(found, ContainerControl).ActiveControl IsNot Nothing
-            found = DirectCast(found, ContainerControl).ActiveControl
+        Do
+            Dim inner = found.Controls.Cast(Of Control).FirstOrDefault(Function(c) c.ContainsFocus)
+            If inner Is Nothing Then Return found
+            found = inner
         Loop
-        Return found
     End Function
 
     ''' <summary>

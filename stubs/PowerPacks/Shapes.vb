@@ -80,7 +80,10 @@ Namespace Microsoft.VisualBasic.PowerPacks
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             MyBase.OnMouseDown(e)
-            If Parent IsNot Nothing Then Parent.Select()
+            ' Focus, not Select: Mono's Select also makes the parent its container's active
+            ' control, which scrolls a scrolled container away, and after a focused control is
+            ' disposed it leaves the parent without the focus.
+            If Parent IsNot Nothing Then Parent.Focus()
             pressed = HitShape(e.Location)
             pressedParent = pressed Is Nothing
             If pressed IsNot Nothing Then pressed.RaiseMouse(Shape.MouseKind.Down, ForShape(pressed, e)) Else ToParent("OnMouseDown", e)
