@@ -36,8 +36,11 @@ Public Class Main1
 
         'Nodzēšam stienu sarakstu
         Tabula.CheckBox1.Checked = False
-        ' Controls.Clear detaches child controls without disposing them, so the same
-        ' StienuSaraksts instance can be added again below.
+        ' Controls.Clear detaches child controls without disposing them, so the drawn shapes are
+        ' disposed first, and the same StienuSaraksts instance can be added again below.
+        For Each zimejums As Control In Form1.Rezgis1.Panel1.Controls.Cast(Of Control).ToArray()
+            If zimejums IsNot StienuSaraksts Then zimejums.Dispose()
+        Next
         Form1.Rezgis1.Panel1.Controls.Clear()
 
         'Pievienojam stienu sarakstu un atgūstam parametrus (Parametrs - 23.01.2012)
@@ -91,6 +94,7 @@ Public Class Main1
         reader = Xml.XmlReader.Create(OpenFileDialogs.FileName, New Xml.XmlReaderSettings())
 
         ds1.ReadXml(reader)
+        reader.Close()
 
         ctr = 0
 
@@ -221,8 +225,6 @@ Public Class Main1
         Form1.Rezgis1.AutoScrollPosition = New System.Drawing.Point(0, 0)
         Form1.Rezgis1.Panel1.SendToBack()
         Form1.Refresh()
-
-        reader.Close()
 
         Cursor = Cursors.Default
     End Sub
@@ -668,12 +670,12 @@ Public Class Main1
         Try
             dsXMLdata.WriteXml(SaveFileDialogs.FileName)
 
+            ' This clears the unsaved-changes flag checked in Main1_Closing, once the file is
+            ' written.
+            Form1.ProjektaParametri.xLabots = False
         Catch ex As Exception
             MsgBox("Neizdevās saglabāt !")
         End Try
-
-        ' This clears the unsaved-changes flag checked in Main1_Closing.
-        Form1.ProjektaParametri.xLabots = False
     End Sub
 
     Private Sub DzēstToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -884,7 +886,9 @@ Public Class Main1
             P5 = Tabula.DataGridView1.Rows(i).Cells("Yass").Value
 
             ' Even and odd rods alternate between Blue and DarkBlue so neighbouring rods can be
-            ' told apart. A Bistams value of 1 overrides both with Red.
+            ' told apart. A Bistams value of 1 overrides both with Red. The pen before this rod's
+            ' is let go first.
+            rod.Dispose()
             If (i And 1) Then
                 rod = New Pen(Brushes.DarkBlue, 4)
             Else
@@ -1038,6 +1042,9 @@ Public Class Main1
         MyBitmap.Save(SaveFileDialogs.FileName, Imaging.ImageFormat.Jpeg)
 
         oGraphics.Dispose()
+        MyBitmap.Dispose()
+        myPen.Dispose()
+        rod.Dispose()
         FrmWaiting.Dispose()
 
         If Environment.OSVersion.Platform = PlatformID.Unix Then

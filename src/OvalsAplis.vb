@@ -154,6 +154,8 @@ Public Class OvalsAplis
     End Sub
 
     Private Sub RectangleShape1_MouseDown1(sender As Object, e As MouseEventArgs) Handles RectangleShape1.MouseDown
+        ' The handle's shape becomes the selected one, so the size set below is its own.
+        setParametri()
         staipit = True
         peleStaipitX = e.X
     End Sub

@@ -139,6 +139,7 @@ Public Class Rezgis
 
                 If Form1.KoZimet = "Skices" Then
                     Dim g As Graphics = Me.CreateGraphics()
+                    g.Dispose()
                 End If
             End If
         End If
@@ -254,7 +255,8 @@ Public Class Rezgis
             cY2 = (CInt(Tabula.DataGridView1.Rows.Item(i).Cells.Item("Yass").Value))
 
             ' Odd rows get dark blue and even rows get blue, so neighbouring segments can be told
-            ' apart.
+            ' apart. The pen before this row's is let go first.
+            iSaSlegaLine.Dispose()
             If i And 1 Then
                 iSaSlegaLine = New Pen(Brushes.DarkBlue, 4)
             Else
@@ -341,6 +343,10 @@ Public Class Rezgis
         e.Dispose()
         brush2.Dispose()
         stringFormat.Dispose()
+        thicker.Dispose()
+        p.Dispose()
+        iSaSlegaLine.Dispose()
+        culoare2.Dispose()
     End Sub
  
     Private Sub Panel1_Move(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel1.Move

@@ -39,7 +39,7 @@ Public Class Stienis
 
         Label1.Text = "L=" & Format(slipums, "0.00")
         'slīpuma noteikšana
-        Label2.Text = "Slīpums =" & Format((LineShape1.Y2 - LineShape1.Y1) / slipums * 100, "0.00")
+        Label2.Text = "Slīpums =" & Format(If(slipums = 0, 0, (LineShape1.Y2 - LineShape1.Y1) / slipums * 100), "0.00")
 
         Return slipums
 
@@ -47,7 +47,11 @@ Public Class Stienis
     End Function
 
 
-    Private Sub Stienis_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    ''' <summary>
+    ''' ShapeContainer1 covers the whole control, so the mouse moves over it. It lies at (0, 0),
+    ''' so e's places are the control's own, as the shapes' are.
+    ''' </summary>
+    Private Sub Stienis_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ShapeContainer1.MouseMove
 
         ' A point moves only while the left button is held.
         If Control.MouseButtons = Windows.Forms.MouseButtons.Left Then
@@ -61,12 +65,12 @@ Public Class Stienis
 
             ' The length is taken before this move, so one step can carry the rod past 300. The
             ' start point is assumed to be on the left, so only moves further left are refused.
-            If (Linija() > 300) And (Control.MousePosition.X < OvalShape1.Left) Then
+            If (Linija() > 300) And (e.X < OvalShape1.Left) Then
                 OvalShape1.Left = OvalShape1.Left
                 OvalShape1.Top = OvalShape1.Top
             Else
-                OvalShape1.Left = Control.MousePosition.X
-                OvalShape1.Top = Control.MousePosition.Y - 25
+                OvalShape1.Left = e.X
+                OvalShape1.Top = e.Y
             End If
 
         End If
@@ -74,19 +78,21 @@ Public Class Stienis
         If IzveletaisPunkts.Text = "BeiguPunkts" Then
             ' The end point is assumed to be on the right, so only moves further right are
             ' refused.
-            If (Linija() > 300) And (Control.MousePosition.X > OvalShape2.Left) Then
+            If (Linija() > 300) And (e.X > OvalShape2.Left) Then
                 OvalShape2.Left = OvalShape2.Left
                 OvalShape2.Top = OvalShape2.Top
 
             Else
-                OvalShape2.Left = Control.MousePosition.X
-                OvalShape2.Top = Control.MousePosition.Y - 25
+                OvalShape2.Left = e.X
+                OvalShape2.Top = e.Y
             End If
         End If
         'ja tās abas izvēlētas abas
         If IzveletaisPunkts.Text = "Stienis" Then
         End If
         
+        ' The line and its labels follow the point just moved.
+        Linija()
     End Sub
 
     Private Sub OvalShape2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OvalShape2.Click

@@ -112,9 +112,9 @@ Public Class Tabula
     End Sub
 
     Private Sub DataGridView1_CellValidating(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles DataGridView1.CellValidating
-        ' An empty cell passes without a range check. Any other value outside -100..100 cancels
-        ' the edit and keeps the user in the cell. Mono hands over the parsed value rather than
-        ' the edited text, so it is compared as text.
+        ' An empty cell passes without a range check. Any other value that is no number, or lies
+        ' outside -100..100, cancels the edit and keeps the user in the cell. Mono hands over the
+        ' parsed value rather than the edited text, so it is compared as text.
         If Convert.ToString(e.FormattedValue) = "" Then Exit Sub
         If DataGridView1.Columns(e.ColumnIndex).Name = "Procenti" Then
 
@@ -123,6 +123,10 @@ Public Class Tabula
         End If
 
 
+        If Not IsNumeric(e.FormattedValue) Then
+            e.Cancel = True
+            Exit Sub
+        End If
         If e.FormattedValue > 100 Then e.Cancel = True
         If e.FormattedValue < -100 Then e.Cancel = True
     End Sub

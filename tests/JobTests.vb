@@ -168,6 +168,14 @@ Public Class JobTests
                 Pump()
                 Assert.Equal("Betona elements", square.Label1.Text)
                 Assert.True(square.Kvadrats.Visible)
+                ' The handle of a shape other than the selected one resizes its own shape.
+                Dim squareSize = square.Size
+                Click(square.ShapeContainer1, 50, 50)
+                Raise(oval.ShapeContainer1, "OnMouseDown", Mouse(handle.Left + 5, handle.Top + 5))
+                Raise(oval.ShapeContainer1, "OnMouseMove", Mouse(handle.Left + 15, handle.Top + 15))
+                Raise(oval.ShapeContainer1, "OnMouseUp", Mouse(handle.Left + 5, handle.Top + 5))
+                Assert.Equal(New Size(177, height + 17), oval.Size)
+                Assert.Equal(squareSize, square.Size)
                 Main.ToolStripButton4.PerformClick()
                 Dim text = Drawn.OfType(Of Global.Caurdure.Teksts).Last()
                 Pump()
@@ -266,6 +274,8 @@ Public Class JobTests
             End Sub)
         Answering(Sub() Main.OpenToolStripButton.PerformClick(), New Object() {Nothing})
         Answering(Sub() Main.SaveToolStripButton.PerformClick(), New Object() {Nothing})
+        ' A save that cannot be written leaves the project unsaved.
+        Assert.Equal({"Neizdevās saglabāt !"}, Answering(Sub() Main.SaveToolStripButton.PerformClick(), "/proc/projekts.ecdx", DialogResult.OK))
         Run(Sub()
                 Assert.Equal(3, Rows.Count)
                 Assert.Equal(5, Drawn.Count)

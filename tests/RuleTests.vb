@@ -61,10 +61,10 @@ Public Class RuleTests
         Answering(Sub() Main.OpenToolStripButton.PerformClick(), path)
         Run(Sub()
                 Dim grid = Forms.Tabula.DataGridView1
-                For Each typed In {"", "100", "-100", "101", "-100.5"}
+                For Each typed In {"", "100", "-100", "101", "-100.5", "abc"}
                     Dim check = CType(Activator.CreateInstance(GetType(DataGridViewCellValidatingEventArgs), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public, Nothing, New Object() {grid.Columns("Procenti").Index, 0, typed}, Nothing), DataGridViewCellValidatingEventArgs)
                     Raise(grid, "OnCellValidating", check)
-                    Assert.True(check.Cancel = (Math.Abs(Val(typed)) > 100), typed)
+                    Assert.True(check.Cancel = (typed <> "" AndAlso (Not IsNumeric(typed) OrElse Math.Abs(Val(typed)) > 100)), typed)
                 Next
                 Assert.True(TypeSlope(0, "22.5"))
                 Assert.False(TypeSlope(0, ""))
