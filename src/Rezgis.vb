@@ -177,12 +177,7 @@ Public Class Rezgis
     End Sub
     Private Sub DoubleBufferPanel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
 
-        Dim iSaEgAreLengths = 100
-        Dim iSaEgAreBreites = 0
-        Dim iJaGarums = 200
-        Dim KrasuGarumi As Boolean = True
-        Dim istasStavoklis As Point
-        Dim thicker As Pen = New Pen(Brushes.LightGray, 1)
+        Dim gridPen As Pen = New Pen(Brushes.LightGray, 1)
 
         Dim x1 = 0
         Dim y1 = 0
@@ -192,9 +187,8 @@ Public Class Rezgis
         Dim stringFormat As New StringFormat()
         stringFormat.Alignment = StringAlignment.Near
 
-        Dim p As Pen = New Pen(Main1.SplitContainer1.Panel1.BackColor, 1)
-        Dim maxyx, maxxx, maxlenghty, maxlenghtx As Integer
-        Dim maxstatusy As Decimal
+        Dim HorizontalLine As Integer
+        Dim stienaGarums As Decimal
 
         ' The grid origin is (100, 100). The 501 vertical lines cover 0 to 500 m and end at x =
         ' 50100, which the horizontal lines then use as their right end.
@@ -203,11 +197,10 @@ Public Class Rezgis
             y1 = 100
             x2 = x2 + 100
             y2 = 3600
-            e.Graphics.DrawLine(thicker, x1, y1, x2, y2)
-            istasStavoklis.X = x2
+            e.Graphics.DrawLine(gridPen, x1, y1, x2, y2)
         Next
 
-        maxxx = x2
+        HorizontalLine = x2
 
         x1 = 0
         y1 = 0
@@ -217,10 +210,9 @@ Public Class Rezgis
         For i = 0 To 35 Step 1
             x1 = 100
             y1 = y1 + 100
-            x2 = maxxx
+            x2 = HorizontalLine
             y2 = y2 + 100
-            e.Graphics.DrawLine(thicker, x1, y1, x2, y2)
-            istasStavoklis.Y = x2
+            e.Graphics.DrawLine(gridPen, x1, y1, x2, y2)
         Next
 
         x1 = 0
@@ -235,16 +227,16 @@ Public Class Rezgis
 
         ' The start depth is added in pixels, on the grid's scale of one pixel per centimetre.
         cY1 = 100 + Form1.ProjektaParametri.PirmaStienaDzilums
-        maxstatusy = Form1.ProjektaParametri.StienaGarums
+        stienaGarums = Form1.ProjektaParametri.StienaGarums
 
-        Dim iSaSlegaLine As Pen = New Pen(Brushes.DeepSkyBlue, 8)
+        Dim rod As Pen = New Pen(Brushes.DeepSkyBlue, 8)
 
         For i = 0 To Tabula.DataGridView1.Rows.Count - 1 Step 1
             ' Procenti is the slope in percent of the rod's length, as in the export. StienaGarums
             ' is the segment length in pixels, at 100 pixels per metre. Example: a length of 300
             ' at 10 gives dy = 0.10 * 300 = 30 and dx = sqrt(90000 - 900) ≈ 298.5.
-            Tabula.DataGridView1.Rows.Item(i).Cells.Item("Yass").Value = CDbl(maxstatusy) * Tabula.DataGridView1.Rows.Item(i).Cells.Item("Procenti").Value / 100
-            Tabula.DataGridView1.Rows.Item(i).Cells.Item("Xass").Value = Math.Sqrt(CDbl(maxstatusy) ^ 2 - Tabula.DataGridView1.Rows.Item(i).Cells.Item("Yass").Value ^ 2)
+            Tabula.DataGridView1.Rows.Item(i).Cells.Item("Yass").Value = CDbl(stienaGarums) * Tabula.DataGridView1.Rows.Item(i).Cells.Item("Procenti").Value / 100
+            Tabula.DataGridView1.Rows.Item(i).Cells.Item("Xass").Value = Math.Sqrt(CDbl(stienaGarums) ^ 2 - Tabula.DataGridView1.Rows.Item(i).Cells.Item("Yass").Value ^ 2)
 
             ' Xass and Yass are rebuilt on every paint. After this step they hold absolute panel
             ' coordinates, not offsets, and other readers see the values from the last paint.
@@ -256,21 +248,21 @@ Public Class Rezgis
 
             ' Odd rows get dark blue and even rows get blue, so neighbouring segments can be told
             ' apart. The pen before this row's is let go first.
-            iSaSlegaLine.Dispose()
+            rod.Dispose()
             If i And 1 Then
-                iSaSlegaLine = New Pen(Brushes.DarkBlue, 4)
+                rod = New Pen(Brushes.DarkBlue, 4)
             Else
-                iSaSlegaLine = New Pen(Brushes.Blue, 4)
+                rod = New Pen(Brushes.Blue, 4)
             End If
 
 
             ' This check comes after the alternating colour, so a dangerous segment is always red
             ' whatever its row number.
             If Tabula.DataGridView1.Rows.Item(i).Cells.Item("Bistams").Value = 1 Then
-                iSaSlegaLine = New Pen(Brushes.Red, 4)
+                rod = New Pen(Brushes.Red, 4)
             End If
 
-            e.Graphics.DrawLine(iSaSlegaLine, cX1, cY1, cX2, cY2)
+            e.Graphics.DrawLine(rod, cX1, cY1, cX2, cY2)
 
             Dim Augstums As RectangleF = New RectangleF(cX2 - 10, cY2 + 10, 50, 50)
             ' Depth is measured from the start depth, not from the top of the grid. With a start
@@ -287,16 +279,16 @@ Public Class Rezgis
             cY1 = Tabula.DataGridView1.Rows.Item(i).Cells.Item("Yass").Value
         Next
 
-        Dim culoare2 As SolidBrush = New SolidBrush(Main1.SplitContainer1.BackColor)
+        Dim bandBrush As SolidBrush = New SolidBrush(Main1.SplitContainer1.BackColor)
         ' AutoScrollPosition is negative once scrolled, so its absolute value is the visible
         ' top-left corner. These bands are filled after the path so the scale labels drawn next
         ' stay readable over it while scrolling.
-        Dim rectstangle As New Rectangle((Math.Abs(Form1.Rezgis1.AutoScrollPosition.X) + 0), (Math.Abs(Form1.Rezgis1.AutoScrollPosition.Y) + 0), 35, Form1.Rezgis1.Height)
-        e.Graphics.FillRectangle(culoare2, rectstangle)
+        Dim verticalBand As New Rectangle(Math.Abs(Form1.Rezgis1.AutoScrollPosition.X), Math.Abs(Form1.Rezgis1.AutoScrollPosition.Y), 35, Form1.Rezgis1.Height)
+        e.Graphics.FillRectangle(bandBrush, verticalBand)
 
 
-        Dim rectstangleHor As New Rectangle((Math.Abs(Form1.Rezgis1.AutoScrollPosition.X) + 0), (Math.Abs(Form1.Rezgis1.AutoScrollPosition.Y) + 0), (Form1.Rezgis1.Width), 16)
-        e.Graphics.FillRectangle(culoare2, rectstangleHor)
+        Dim horizontalBand As New Rectangle(Math.Abs(Form1.Rezgis1.AutoScrollPosition.X), Math.Abs(Form1.Rezgis1.AutoScrollPosition.Y), Form1.Rezgis1.Width, 16)
+        e.Graphics.FillRectangle(bandBrush, horizontalBand)
 
         x1 = 0
         y1 = 0
@@ -310,11 +302,8 @@ Public Class Rezgis
             y1 = 100
             x2 = x2 + 100
             y2 = 3600
-            Dim asdsd As RectangleF = New RectangleF(x1, y1, 50, 50)
-
-            asdsd = New RectangleF(x1 - 7, (Math.Abs(Form1.Rezgis1.AutoScrollPosition.Y) + 1), 50, 50)
-            e.Graphics.DrawString(i & " m.", Me.Font, brush2, asdsd, stringFormat)
-            istasStavoklis.X = x2
+            Dim newRectangleF As RectangleF = New RectangleF(x1 - 7, (Math.Abs(Form1.Rezgis1.AutoScrollPosition.Y) + 1), 50, 50)
+            e.Graphics.DrawString(i & " m.", Me.Font, brush2, newRectangleF, stringFormat)
         Next
 
 
@@ -331,22 +320,19 @@ Public Class Rezgis
         For i = 0 To 35 Step 1
             x1 = 100
             y1 = y1 + 100
-            x2 = maxxx
+            x2 = HorizontalLine
             y2 = y2 + 100
 
-            Dim asdsd As RectangleF = New RectangleF((Math.Abs(Form1.Rezgis1.AutoScrollPosition.X) + 1), y1 - 10, 50, 50)
-            e.Graphics.DrawString((i - plakne) & " m.", Me.Font, brush2, asdsd, stringFormat)
-
-            istasStavoklis.Y = x2
+            Dim newRectangleF As RectangleF = New RectangleF((Math.Abs(Form1.Rezgis1.AutoScrollPosition.X) + 1), y1 - 10, 50, 50)
+            e.Graphics.DrawString((i - plakne) & " m.", Me.Font, brush2, newRectangleF, stringFormat)
         Next
 
         e.Dispose()
         brush2.Dispose()
         stringFormat.Dispose()
-        thicker.Dispose()
-        p.Dispose()
-        iSaSlegaLine.Dispose()
-        culoare2.Dispose()
+        gridPen.Dispose()
+        rod.Dispose()
+        bandBrush.Dispose()
     End Sub
  
     Private Sub Panel1_Move(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel1.Move
