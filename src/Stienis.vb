@@ -27,21 +27,21 @@ Public Class Stienis
         LineShape1.Y1 = OvalShape1.Top + (OvalShape1.Height) / 2
         LineShape1.X2 = OvalShape2.Left + (OvalShape2.Width) / 2
         LineShape1.Y2 = OvalShape2.Top + (OvalShape2.Height) / 2
-        Dim X_vieta_pirma As Decimal = 0
-        Dim Y_vieta_otra As Decimal = 0
-        Dim slipums As Decimal = 0
+        Dim X_starpiba As Decimal = 0
+        Dim Y_starpiba As Decimal = 0
+        Dim garums As Decimal = 0
 
-        X_vieta_pirma = LineShape1.X2 - LineShape1.X1
-        Y_vieta_otra = LineShape1.Y2 - LineShape1.Y1
+        X_starpiba = LineShape1.X2 - LineShape1.X1
+        Y_starpiba = LineShape1.Y2 - LineShape1.Y1
         'pitagora teorema
-        slipums = CDec(Math.Sqrt((X_vieta_pirma * X_vieta_pirma) + (Y_vieta_otra * Y_vieta_otra)))
+        garums = CDec(Math.Sqrt((X_starpiba * X_starpiba) + (Y_starpiba * Y_starpiba)))
 
 
-        Label1.Text = "L=" & Format(slipums, "0.00")
+        Label1.Text = "L=" & Format(garums, "0.00")
         'slīpuma noteikšana
-        Label2.Text = "Slīpums =" & Format(If(slipums = 0, 0, (LineShape1.Y2 - LineShape1.Y1) / slipums * 100), "0.00")
+        Label2.Text = "Slīpums =" & Format(If(garums = 0, 0, (LineShape1.Y2 - LineShape1.Y1) / garums * 100), "0.00")
 
-        Return slipums
+        Return garums
 
 
     End Function
