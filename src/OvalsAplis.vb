@@ -28,16 +28,16 @@ Public Class OvalsAplis
 
         ' This instance has no state of its own. Grid edits on it go to the Shared fields, and
         ' Paint reads them from there.
-        Dim myPropertiesGridObject As New Caurdure.OvalsAplis.AplaParametri
-        Caurdure.OvalsAplis.AplaParametri.FigurasPlatums = Me.Width
-        Caurdure.OvalsAplis.AplaParametri.FigurasAugstums = Me.Height
-        Caurdure.OvalsAplis.AplaParametri.AplaKrasa = OvalShape1.BorderColor
-        Caurdure.OvalsAplis.AplaParametri.Nosaukums = Label1.Text
-        Caurdure.OvalsAplis.AplaParametri.LinijasBiezums = OvalShape1.BorderWidth
+        Dim myPropertiesGridObject As New AplaParametri
+        AplaParametri.FigurasPlatums = Me.Width
+        AplaParametri.FigurasAugstums = Me.Height
+        AplaParametri.AplaKrasa = OvalShape1.BorderColor
+        AplaParametri.Nosaukums = Label1.Text
+        AplaParametri.LinijasBiezums = OvalShape1.BorderWidth
         ' Depth is worked out from Top as (Top - 100) / 100, rounded to two places. For example,
         ' Top 350 gives "2.5 (m.)". Distance uses Left in the same way.
-        Caurdure.OvalsAplis.AplaParametri.KomunikacijasDzilums = Math.Round((Me.Top - 100) / 100, 2) & " (m.)"
-        Caurdure.OvalsAplis.AplaParametri.KomunikacijasAttalums = Math.Round((Me.Left - 100) / 100, 2) & " (m.)"
+        AplaParametri.KomunikacijasDzilums = Math.Round((Me.Top - 100) / 100, 2) & " (m.)"
+        AplaParametri.KomunikacijasAttalums = Math.Round((Me.Left - 100) / 100, 2) & " (m.)"
 
         ' Paint compares against this name to decide which shape takes the grid values.
         Main1.TextBoxPropertyObject.Text = Me.Name
@@ -62,8 +62,6 @@ Public Class OvalsAplis
 
         If PeleKreisaisNospiests = True Then
 
-            Dim Tagadejapozicija As Point
-            Tagadejapozicija = Form1.Rezgis1.AutoScrollPosition
             ' Subtracting the grab point from MouseDown keeps the shape from jumping to put its
             ' corner under the cursor.
             Me.Top = MousePosition.Y - pelesVietaFiguraY - Form1.Rezgis1.Panel1.Top - 57 - Main1.Top
@@ -168,8 +166,8 @@ Public Class OvalsAplis
         If staipit Then
             ' The size grows by the handle-local mouse offset less 5. For example, Width 150 and
             ' e.X 12 give 157.
-            Caurdure.OvalsAplis.AplaParametri.FigurasPlatums = Me.Width + e.X - 5
-            Caurdure.OvalsAplis.AplaParametri.FigurasAugstums = Me.Height + e.Y - 5
+            AplaParametri.FigurasPlatums = Me.Width + e.X - 5
+            AplaParametri.FigurasAugstums = Me.Height + e.Y - 5
             ' Paint applies the new size, but only when this shape's name is the selected one.
             Me.Refresh()
             Me.BringToFront()

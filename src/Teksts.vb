@@ -101,10 +101,10 @@ Public Class Teksts
         ' Depth is the control's top edge below the 100 px margin, at 100 px per metre. Top is
         ' a place in Panel1, which scrolls with the text, so the scroll is not added. Example: Top
         ' 300 gives (300-100)*0.01 = 2 m.
-        Parametri.KomunikacijasDzilums = CStr((Me.Top - 100) * 0.01) & " (m.)"
+        Parametri.KomunikacijasDzilums = (Me.Top - 100) * 0.01 & " (m.)"
         ' Distance is taken at the label's horizontal centre and rounded to two decimals. Example:
         ' Left 300 and Width 40 give (300-100+20)/100 = 2.2 m.
-        Parametri.KomunikacijasAttalums = CStr(Math.Round((Me.Left - 100 + Me.Width / 2) / 100, 2)) & " (m.)"
+        Parametri.KomunikacijasAttalums = Math.Round((Me.Left - 100 + Me.Width / 2) / 100, 2) & " (m.)"
 
         Main1.TextBoxPropertyObject.Text = Me.Name
         Main1.PropertyGrid1.SelectedObject = Parametri
@@ -153,8 +153,8 @@ Public Class Teksts
             Form1.ProjektaParametri.xLabots = True
         End If
         If peleUzAplaIzmeru = True Then
-            Me.Width = CType(Form1.MousePosition.X + 10, Integer)
-            Me.Height = CType(Form1.MousePosition.Y - 50, Integer)
+            Me.Width = Form1.MousePosition.X + 10
+            Me.Height = Form1.MousePosition.Y - 50
         End If
     End Sub
     Private Sub Teksts_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
@@ -170,8 +170,8 @@ Public Class Teksts
         Label1.ForeColor = Parametri.Color
 
         ' Keeps a 5 px margin around the auto-sized label.
-        Me.Width = CType(Label1.Width + 5, Integer)
-        Me.Height = CType(Label1.Height + 5, Integer)
+        Me.Width = Label1.Width + 5
+        Me.Height = Label1.Height + 5
 
         Me.BackColor = Color.Transparent
         ' Only the control whose name is shown in the property panel comes to the front.
