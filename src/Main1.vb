@@ -69,8 +69,6 @@ Public Class Main1
         Form1.Refresh()
 
         Dim OpenFileDialogs As New OpenFileDialog
-        Dim words() As String
-        Dim virkne As String = ""
         OpenFileDialogs.Filter = "Caurdures (*.ecdx)|*.ecdx|All Files (*.*)|*.*"
         ' Cancelling the dialog leaves the current project untouched. Only after OK are the
         ' parameters reset and the drawing cleared.
@@ -79,9 +77,6 @@ Public Class Main1
         Else
             Exit Sub
         End If
-
-        Dim rowcount As Integer
-        Dim ColumnsCount As Integer
 
         Cursor = Cursors.WaitCursor
 
@@ -370,7 +365,7 @@ Public Class Main1
     ''' <summary>
     ''' A missing parameter is added rather than reported, so both paths return "OK".
     ''' </summary>
-    Function SetParameterValue(ByVal ParameterName As String, ByVal defValue As String) As String
+    Function SetParameterValue(ByVal ParameterName As String, ByVal NewValue As String) As String
         Dim ret As String
         Dim row As DataSet1.DefaultSettingsRow
 
@@ -378,7 +373,7 @@ Public Class Main1
 
         For Each row In Me.DataSet1.DefaultSettings
             If row.Parameter = ParameterName Then
-                row.Value = defValue
+                row.Value = NewValue
                 ret = "OK"
                 Return ret
             End If
@@ -386,7 +381,7 @@ Public Class Main1
 
         row = Me.DataSet1.DefaultSettings.NewDefaultSettingsRow
         row.Parameter = ParameterName
-        row.Value = defValue
+        row.Value = NewValue
 
         Me.DataSet1.DefaultSettings.Rows.Add(row)
 
@@ -620,8 +615,7 @@ Public Class Main1
         For Each rowCtl In Form1.Rezgis1.Panel1.Controls
 
             If (rowCtl.Tag = "KomunikacijasObjektsKvadrats") Or (rowCtl.Tag = "KomunikacijasObjektsOvals") Then
-                Dim Komunikacija As New OvalsAplis
-                Komunikacija = rowCtl
+                Dim Komunikacija As OvalsAplis = rowCtl
                 dRow = dsXMLdata.Tables("KomunikacijuObjekti").NewRow
                 dRow.Item("ID") = rowCtl.Name
                 dRow.Item("KomunikacijasNosaukums") = Komunikacija.Label1.Text
@@ -632,14 +626,12 @@ Public Class Main1
                 dRow.Item("LinijasBiezums") = Komunikacija.OvalShape1.BorderWidth
                 Dim LinijasKrasa As Color = Komunikacija.OvalShape1.BorderColor
                 dRow.Item("LinijasKrasa") = LinijasKrasa.ToArgb
-                dRow.Item("LinijasKrasa") = LinijasKrasa.ToArgb
                 dRow.Item("KomunikacijasVeids") = Komunikacija.Label2.Text
                 dsXMLdata.Tables("KomunikacijuObjekti").Rows.Add(dRow)
             End If
 
             If rowCtl.Tag = "KomunikacijasTeksts" Then
-                Dim Komunikacija As New Teksts
-                Komunikacija = rowCtl
+                Dim Komunikacija As Teksts = rowCtl
                 dRow = dsXMLdata.Tables("KomunikacijuObjekti").NewRow
                 dRow.Item("ID") = rowCtl.Name
                 dRow.Item("KomunikacijasNosaukums") = Komunikacija.Parametri.Text
@@ -769,13 +761,6 @@ Public Class Main1
         oGraphics.Clear(Color.White)
 
         'Zīmējam koordinātu tīkliņu
-        Dim X1 As Integer = 100
-        Dim Y1 As Integer = 0
-        Dim X2 As Integer = 200
-        Dim Y2 As Integer = 200
-        Dim distance As Boolean = True
-        Dim p1 As Point
-
         Dim myPen As Pen = New Pen(Brushes.LightGray, 1)
 
         Dim startX As Integer = 0
@@ -803,7 +788,6 @@ Public Class Main1
             Dim newRectangleF As New RectangleF(startX, startY, 50, 50)
             oGraphics.DrawString(metriX & " m.", Font, myBrush, newRectangleF, strFormat)
 
-            p1.X = lengthX
             metriX += 1
         Loop Until (metriX > 500)
 
@@ -839,7 +823,6 @@ Public Class Main1
             ' or near the rod start.
             oGraphics.DrawString(metriY - pirma_stienas_dzilums & " m.", Font, myBrush, newRectangleF, strFormat)
 
-            p1.Y = lengthX
             metriY += 1
         Loop Until (metriY > 35)
 
@@ -857,9 +840,9 @@ Public Class Main1
         Dim P4 As Integer = 0
         Dim P5 As Integer = 0
 
-        Dim X4 As Decimal
+        Dim stienaGarums As Decimal
         Y3 = 100 + Form1.ProjektaParametri.PirmaStienaDzilums
-        X4 = Form1.ProjektaParametri.StienaGarums
+        stienaGarums = Form1.ProjektaParametri.StienaGarums
 
         Dim rod As Pen = New Pen(Brushes.DeepSkyBlue, 8)
         Dim i As Integer
@@ -868,13 +851,13 @@ Public Class Main1
         ' absolute bitmap coordinates.
         For i = 0 To Tabula.DataGridView1.Rows.Count - 1
             'Aprēķina stieņa garumu un uzliek sākuma kordtopetnātes
-            Tabula.DataGridView1.Rows(i).Cells("Yass").Value = (Tabula.DataGridView1.Rows(i).Cells("Procenti").Value / 100) * X4
+            Tabula.DataGridView1.Rows(i).Cells("Yass").Value = (Tabula.DataGridView1.Rows(i).Cells("Procenti").Value / 100) * stienaGarums
             ' The rod's slope percent gives its vertical drop and Pythagoras gives its horizontal
             ' run, so every rod has the full StienaGarums length. For example, with StienaGarums
             ' 300 and Procenti 10, Yass = 0.10 * 300 = 30 and Xass = sqrt(90000 - 900) ≈ 298.5. A
             ' Procenti with magnitude above 100 makes the radicand negative, and Math.Sqrt then
             ' returns NaN.
-            Tabula.DataGridView1.Rows(i).Cells("Xass").Value = Math.Sqrt((X4 * X4) - (Tabula.DataGridView1.Rows(i).Cells("Yass").Value * Tabula.DataGridView1.Rows(i).Cells("Yass").Value))
+            Tabula.DataGridView1.Rows(i).Cells("Xass").Value = Math.Sqrt((stienaGarums * stienaGarums) - (Tabula.DataGridView1.Rows(i).Cells("Yass").Value * Tabula.DataGridView1.Rows(i).Cells("Yass").Value))
 
             ' This turns the relative offsets into bitmap coordinates by adding the previous end
             ' point. The first rod starts at (100, 100 + PirmaStienaDzilums).
