@@ -878,6 +878,7 @@ Public Class Main1
                 rod = New Pen(Brushes.Blue, 4)
             End If
             If Tabula.DataGridView1.Rows(i).Cells("Bistams").Value = 1 Then
+                rod.Dispose()
                 rod = New Pen(Brushes.Red, 4)
             End If
 

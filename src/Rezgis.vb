@@ -259,6 +259,7 @@ Public Class Rezgis
             ' This check comes after the alternating colour, so a dangerous segment is always red
             ' whatever its row number.
             If Tabula.DataGridView1.Rows.Item(i).Cells.Item("Bistams").Value = 1 Then
+                rod.Dispose()
                 rod = New Pen(Brushes.Red, 4)
             End If
 
